@@ -21,7 +21,7 @@ Public Class Form1
         Dim partner As Partnerclass
 
         c.Dsdaten = dsdaten
-        c.ParamCollection.Clear()
+        c.PartnerCollection.Clear()
         c.ParamCollection.Clear()
         c.Check_Parameter()
         lbljahr.Text = c.Jahr.ToString
@@ -196,9 +196,10 @@ Public Class Form1
 
                 Dim Erg = db.Get_file("Select * from edoka_doc_retrival_job where jobnr=" & item.Text, SaveFileDialog1.FileName, "Datei")
                 ' An empty result from Get_file counts as failure. Only on success is the file
-                ' opened and the status set to 3.
+                ' opened and the status set to 3. Under Mono, Process.Start cannot open a document
+                ' itself, so the desktop's opener xdg-open opens it.
                 If Not Erg = "" Then
-                    Process.Start(SaveFileDialog1.FileName)
+                    Process.Start("xdg-open", """" & SaveFileDialog1.FileName & """")
                     db.Update_Jobstatus(item.Text, 3)
                 End If
                 db = Nothing
@@ -241,7 +242,7 @@ Public Class Form1
 
                 Dim Erg = db.Get_file("Select * from edoka_doc_retrival_job where jobnr=" & item.Text, SaveFileDialog1.FileName, "Datei")
                 If Not Erg = "" Then
-                    Process.Start(SaveFileDialog1.FileName)
+                    Process.Start("xdg-open", """" & SaveFileDialog1.FileName & """")
                     db.Update_Jobstatus(item.Text, 3)
                 End If
                 db = Nothing

@@ -15,6 +15,15 @@ Public Class clsUser
         usertable.Tables(0).Rows.Add(datarow)
         usertable.WriteXml(Application.StartupPath & "\users.xml")
     End Sub
+    ' Writes Userdata to users.xml, TGNummer encrypted as in create_usertable; Userdata stays decrypted.
+    Public Sub save_usertable()
+        Dim usertable As DataSet = Userdata.Copy
+        usertable.AcceptChanges()
+        For Each userrow As DataRow In usertable.Tables(0).Rows
+            userrow(0) = Crypto.EncryptText(userrow(0).ToString, "<USERS_FILE_KEY>")
+        Next
+        usertable.WriteXml(Application.StartupPath & "\users.xml")
+    End Sub
     Public Function check_user(user As String) As Boolean
 
         If Not IO.File.Exists(Application.StartupPath & "\users.xml") Then

@@ -1,7 +1,7 @@
 Imports System.Data.sqlclient
 
 Public Class clsdb
-    Private m_connectionstring As String
+    Private m_connectionstring As String = My.Settings.ConnectionString
 
   
     Public Property Connectionstring() As String
@@ -12,7 +12,7 @@ Public Class clsdb
             m_connectionstring = value
         End Set
     End Property
-    Public dsdaten As DataSet
+    Public dsdaten As New DataSet
     Public dadaten As SqlDataAdapter
     Private sql As String
 
