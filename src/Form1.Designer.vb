@@ -176,6 +176,7 @@ Partial Class Form1
         '
         'btnDokumenteAnfordern
         '
+        Me.btnDokumenteAnfordern.Enabled = False
         Me.btnDokumenteAnfordern.Location = New System.Drawing.Point(6, 19)
         Me.btnDokumenteAnfordern.Name = "btnDokumenteAnfordern"
         Me.btnDokumenteAnfordern.Size = New System.Drawing.Size(133, 23)

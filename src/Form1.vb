@@ -144,6 +144,7 @@ Public Class Form1
     End Sub
     Public Sub Refreshlist()
         lstJob.Items.Clear()
+        Downloadable = False
         Dim db As New clsdb
         db.Get_Jobstatus(UserID)
 
@@ -220,7 +221,7 @@ Public Class Form1
     Dim Downloadable As Boolean
     ''' <summary>
     ''' The context menu reads this flag, so the right-click download option follows the last
-    ''' clicked row.
+    ''' clicked row. Refreshlist resets it, as it clears the rows and their selection.
     ''' </summary>
     Private Sub lstJob_Click(sender As Object, e As EventArgs) Handles lstJob.Click
         Downloadable = False
@@ -260,10 +261,11 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        ' Clearing first means a failed import leaves empty lists and no year.
+        ' Clearing first means a failed import leaves empty lists, no year and no request button.
         lbpartner.Items.Clear()
         lbparam.Items.Clear()
         lbljahr.Text = ""
+        btnDokumenteAnfordern.Enabled = False
         HasError = False
 
         Dim db As New clsImport

@@ -33,7 +33,7 @@ Public Class clsImport
                 ' Datei einlesen
                 FillDataTableFromText(Datei)
 
-                Return True
+                Return dsdaten.Tables.Count > 0
 
             Else
                 Return False
@@ -98,6 +98,7 @@ Public Class clsImport
                     Return True
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    Return False
                 End Try
             Case "XLSX"
 
@@ -109,6 +110,7 @@ Public Class clsImport
                     Return True
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    Return False
                 End Try
         End Select
 

@@ -23,7 +23,7 @@ Public Class clsdb
         dadaten = New SqlDataAdapter(sql, Connectionstring)
         dadaten.SelectCommand.Parameters.AddWithValue("@partnernr", Partnernr)
         dadaten.Fill(dsdaten, "Partner")
-        If dsdaten.Tables(0).Rows.Count < 1 Then
+        If dsdaten.Tables("Partner").Rows.Count < 1 Then
             Return False
         Else
             Return True
@@ -86,6 +86,7 @@ Public Class clsdb
 
                 Return Insertcmd.Parameters("@Retvalue").Value.ToString()
             Else
+                dsdaten.Clear()
                 da.Fill(dsdaten, "Jobstatus")
                 Return ""
             End If
@@ -130,16 +131,15 @@ Public Class clsdb
             FileSize = UBound(Filedata)
 
 
-            Dim fs As New IO.FileStream(filename, IO.FileMode.Create, IO.FileAccess.Write)
+            Using fs As New IO.FileStream(filename, IO.FileMode.Create, IO.FileAccess.Write)
 
-            fs.Write(Filedata, 0, CInt(FileSize + 1))
+                fs.Write(Filedata, 0, CInt(FileSize + 1))
 
 
-            fs.Close()
-            fs = Nothing
+            End Using
             Return filename
         Catch e As Exception
-
+            MsgBox("Get_file::" & e.Message)
             Return ""
         Finally
             cb = Nothing

@@ -19,6 +19,9 @@ Public Class DbTests
         db.Insert_Parameter(jobnr, "P1", "D1", "2023")
         db.DokZugriff_Journal(jobnr)
         db.Get_Jobstatus("anfrage")
+        ' A second refresh replaces the rows instead of adding to them.
+        db.Get_Jobstatus("anfrage")
+        Assert.Equal(1, db.dsdaten.Tables(0).Rows.Count)
         Dim row As DataRow = db.dsdaten.Tables(0).Rows(0)
         Assert.Equal({jobnr, "2023", "4711,4712", "1", ""}, {row("Jobnr").ToString, row("Steuerjahr").ToString, row("Partner"), row("Status").ToString, row("Datei")})
         Assert.Equal(1L, Execute("select count(*) from edoka_doc_retrival_job_parameter where jobnr=@p0 and dokumenttyp=@p1", jobnr, "D1"))
@@ -49,6 +52,10 @@ Public Class DbTests
         Execute("insert or ignore into partner(nrpar00) values(@p0)", 4711)
         Assert.True(New clsdb().Check_Partner_Exists(4711))
         Assert.False(New clsdb().Check_Partner_Exists(4713))
+        ' The partner is found even after the job status was loaded into the same data set.
+        Dim db As New clsdb
+        db.Get_Jobstatus("niemand")
+        Assert.True(db.Check_Partner_Exists(4711))
 
         Dim file As String = IO.Path.GetTempFileName & ".csv"
         IO.File.WriteAllText(file, "Partnernr;Steuerjahr;Dokumenttyp;Parametertyp;Zeitraum" & vbLf &
