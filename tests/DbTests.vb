@@ -1,4 +1,4 @@
-' Runs through clsdb and clsdata against the SQL Server stand-in that test.sh starts.
+' Runs through clsdb and clsdata against the SQL Server stand-in that run.sh starts.
 Public Class DbTests
     Friend Shared Function Execute(sql As String, ParamArray values() As Object) As Object
         Using cn As New SqlConnection(New clsdb().Connectionstring), cmd As New SqlCommand(sql, cn)
