@@ -149,29 +149,29 @@ Public Class Form1
         db.Get_Jobstatus(UserID)
 
         For Each row As DataRow In db.dsdaten.Tables(0).Rows
-            Dim lvgroup As ListViewItem = New ListViewItem
-            lvgroup.Text = row("Jobnr")
-            lvgroup.SubItems.Add(row("Steuerjahr").ToString)
-            lvgroup.SubItems.Add(row("Partner").ToString)
-            lvgroup.SubItems.Add(row("Statusdatum"))
-            lvgroup.SubItems.Add(row("Status").ToString)
-            lvgroup.SubItems.Add(row("Datei").ToString)
+            Dim item As ListViewItem = New ListViewItem
+            item.Text = row("Jobnr")
+            item.SubItems.Add(row("Steuerjahr").ToString)
+            item.SubItems.Add(row("Partner").ToString)
+            item.SubItems.Add(row("Statusdatum"))
+            item.SubItems.Add(row("Status").ToString)
+            item.SubItems.Add(row("Datei").ToString)
             ' A Datei value of "download" marks a finished job that can be saved.
             If row("datei") = "download" Then
-                lvgroup.SubItems.Item(5).Font = New Font(lvgroup.SubItems(4).Font, FontStyle.Underline)
+                item.SubItems.Item(5).Font = New Font(item.SubItems(4).Font, FontStyle.Underline)
             End If
             ' Without this, the item style would override the underlined font on subitem 5.
-            lvgroup.UseItemStyleForSubItems = False
-            lstJob.Items.Add(lvgroup)
+            item.UseItemStyleForSubItems = False
+            lstJob.Items.Add(item)
         Next
     End Sub
 
     Private Sub lstJob_DrawSubItem(sender As Object, e As DrawListViewSubItemEventArgs) Handles lstJob.DrawSubItem
-        Dim kntActiveStatus As String = e.Item.Text
+        Dim itemText As String = e.Item.Text
 
-        If kntActiveStatus.StartsWith("Hallo") Then
+        If itemText.StartsWith("Hallo") Then
 
-            e.Graphics.DrawString(kntActiveStatus, New Font(e.Item.Font.FontFamily, e.Item.Font.Size, FontStyle.Underline), Brushes.Blue, e.Item.Position)
+            e.Graphics.DrawString(itemText, New Font(e.Item.Font.FontFamily, e.Item.Font.Size, FontStyle.Underline), Brushes.Blue, e.Item.Position)
 
         Else
             e.DrawDefault = True
@@ -181,7 +181,7 @@ Public Class Form1
     ''' <summary>
     ''' Because lstJob is OwnerDraw, the headers must be drawn explicitly or they stay blank.
     ''' </summary>
-    Private Sub ListView1_DrawColumnHeader(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles lstJob.DrawColumnHeader
+    Private Sub lstJob_DrawColumnHeader(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles lstJob.DrawColumnHeader
         e.DrawDefault = True
     End Sub
 
@@ -209,10 +209,10 @@ Public Class Form1
         End If
     End Sub
     Private Function Get_Username() As String
-        Dim hugo As String
-        hugo = Environment.UserName
+        Dim username As String
+        username = Environment.UserName
         ' With no backslash, IndexOf returns -1, so the whole name is kept.
-        Get_Username = hugo.Substring(hugo.IndexOf("\") + 1)
+        Get_Username = username.Substring(username.IndexOf("\") + 1)
     End Function
 
     Private Sub BeendenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BeendenToolStripMenuItem.Click
@@ -268,11 +268,11 @@ Public Class Form1
         btnDokumenteAnfordern.Enabled = False
         HasError = False
 
-        Dim db As New clsImport
+        Dim importer As New clsImport
         ' The form keeps the importer's DataSet reference, taken before Import_file runs.
         ' Validate_Parameter passes that reference on to c.
-        dsdaten = db.dsdaten
-        If Not db.Import_file() Then
+        dsdaten = importer.dsdaten
+        If Not importer.Import_file() Then
             MsgBox("Datenimport fehlgeschlagen")
         Else
             Call Validate_Parameter()
