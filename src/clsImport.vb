@@ -91,8 +91,8 @@ Public Class clsImport
 
 
                 Try
-                    Dim oldbimport As New XLSLib.clsXLSLib
-                    table = oldbimport.Get_Excel(file, True)
+                    Dim excelimport As New XLSLib.clsXLSLib
+                    table = excelimport.Get_Excel(file, True)
 
                     dsdaten.Tables.Add(table)
                     Return True
@@ -103,8 +103,8 @@ Public Class clsImport
             Case "XLSX"
 
                 Try
-                    Dim oldbimport As New XLSLib.clsXLSLib
-                    table = oldbimport.Get_Excel(file, True)
+                    Dim excelimport As New XLSLib.clsXLSLib
+                    table = excelimport.Get_Excel(file, True)
 
                     dsdaten.Tables.Add(table)
                     Return True

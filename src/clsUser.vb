@@ -38,8 +38,8 @@ Public Class clsUser
         Else
 
             Userdata.ReadXml(Application.StartupPath & "\users.xml")
-            For Each pworow As DataRow In Userdata.Tables(0).Rows
-                pworow(0) = Crypto.DecryptText(pworow(0).ToString, "<USERS_FILE_KEY>")
+            For Each userrow As DataRow In Userdata.Tables(0).Rows
+                userrow(0) = Crypto.DecryptText(userrow(0).ToString, "<USERS_FILE_KEY>")
             Next
             UserRechte = -1
             For Each userrow As DataRow In Userdata.Tables(0).Rows
