@@ -63,7 +63,6 @@ Public Class clsdb
 
 
         Insertcmd.CommandType = CommandType.StoredProcedure
-        Dim table As New DataTable()
         Dim da = New SqlDataAdapter(Insertcmd)
 
         Insertcmd.Connection = cn
@@ -100,7 +99,6 @@ Public Class clsdb
             Insertcmd.Dispose()
 
             da.Dispose()
-            table.Dispose()
         End Try
 
     End Function
